@@ -1,0 +1,8 @@
+Module Program
+
+  Sub Main()
+    Application.EnableVisualStyles()
+    Application.Run(New LayoutForm)
+  End Sub
+
+End Module
