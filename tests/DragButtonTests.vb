@@ -87,11 +87,11 @@ Public Class DragButtonTests
   End Sub
 
   <Fact>
-  Public Sub ChildMouseEventsAreRelayedAsTheTilesOwn()
+  Public Sub MouseEventsOfChildrenAndTileReachTheCallersHandlers()
     Dim tile As New DragButton
     Dim heard As List(Of String) = Listen(tile)
     Dim mouse As New MouseEventArgs(MouseButtons.Left, 1, 2, 3, 0)
-    For Each child As Control In New Control() {tile.lnTop, tile.lnLeft, tile.lnRight, tile.lnBottom, tile.picOption}
+    For Each child As Control In New Control() {tile.lnTop, tile.lnLeft, tile.lnRight, tile.lnBottom, tile.picOption, tile}
       For Each name As String In New String() {"MouseDown", "MouseMove", "MouseUp", "MouseLeave"}
         heard.Clear()
         Fire(child, name, If(name = "MouseLeave", EventArgs.Empty, mouse))
@@ -101,19 +101,14 @@ Public Class DragButtonTests
   End Sub
 
   <Fact>
-  Public Sub TilesOwnEventsReachTheCallersHandlers()
+  Public Sub ResizeAndPaintReachTheCallersHandlers()
     Dim tile As New DragButton
     Dim heard As List(Of String) = Listen(tile)
-    Dim mouse As New MouseEventArgs(MouseButtons.Left, 1, 2, 3, 0)
-    Fire(tile, "MouseDown", mouse)
-    Fire(tile, "MouseMove", mouse)
-    Fire(tile, "MouseUp", mouse)
-    Fire(tile, "MouseLeave", EventArgs.Empty)
     tile.Width = 200
     Using canvas As New Bitmap(10, 10), g As Graphics = Graphics.FromImage(canvas)
       Fire(tile, "Paint", New PaintEventArgs(g, New Rectangle(0, 0, 10, 10)))
     End Using
-    Assert.Equal(New String() {"MouseDown", "MouseMove", "MouseUp", "MouseLeave", "Resize", "Paint"}, heard)
+    Assert.Equal(New String() {"Resize", "Paint"}, heard)
   End Sub
 
   <Fact>
